@@ -77,4 +77,27 @@ Public Class DisplayDevice
 		Return DevMode.DeviceName
 	End Function
 
+	''' <summary>
+	''' Returns the DeviceString of the device whose name, trimmed as GetTrimmedDeviceName trims it,
+	''' equals deviceName; an empty string when no device matches.
+	''' </summary>
+	Public Shared Function GetDeviceString(deviceName As String) As String
+		Dim DevMode As New DISPLAY_DEVICE()
+		DevMode.cb = Marshal.SizeOf(DevMode)
+		Dim i As Int32 = 0
+
+		Do While EnumDisplayDevices(Nothing, i, DevMode, 0)
+			Dim name As String = DevMode.DeviceName
+			If name.IndexOf("\\") > -1 Then
+				name = name.Substring(name.LastIndexOf("\")+1)
+			End If
+			If name = deviceName Then
+				Return DevMode.DeviceString
+			End If
+			i += 1
+		Loop
+
+		Return ""
+	End Function
+
 End Class
