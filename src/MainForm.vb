@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 Imports System.IO
 Imports System.Runtime.Serialization.Formatters.Binary
+Imports System.Security.Cryptography
 
 Public Class MainForm
 
@@ -43,6 +44,77 @@ Public Class MainForm
         Me.DataGridView1.Rows(i).Tag = p
     End Sub
 
+    '---
+    '概要:
+    '自動表示までの待ち時間（分）を最初から数え直す
+    '---
+    Private Sub AutoPlayTimer_Restart()
+        Me.AutoPlayTimer.Stop()
+        Me.AutoPlayTimer.Interval = RegistryIO.Option_AutoPlayWaitTime * 60000
+        Me.AutoPlayTimer.Start()
+    End Sub
+
+    '---
+    '概要:
+    'パターンを全画面で表示する
+    '暗号化モードでは、パターンのファイルを一時フォルダに復号してから表示し、表示が終わったら削除する
+    '---
+    Private Sub Pattern_Play(ByVal p As PatternData, ByVal autoPlay As Boolean)
+
+        Me.AutoPlayTimer.Stop()
+        Dim tempDirPath As String = Nothing
+        Try
+            Dim dataDirPath As String = p.PatternPath
+            If RegistryIO.ehaSaver_EncryptionMode Then
+                tempDirPath = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+                Me.Pattern_Decrypt(p.PatternPath, tempDirPath)
+                dataDirPath = tempDirPath
+            End If
+
+            Using f As New PlayPatternForm
+                f.dataDirPath = dataDirPath
+                f.autoPlay = autoPlay
+                f.ShowDialog(Me)
+            End Using
+        Catch ex As Exception
+            MessageBox.Show("パターンの表示に失敗しました。" & vbCrLf &
+                            "パターン名: " & p.PatternName & vbCrLf & vbCrLf &
+                            ex.Message,
+                            My.Application.Info.Title,
+                            MessageBoxButtons.OK,
+                            MessageBoxIcon.Error)
+        Finally
+            '表示中に隠れたメインウィンドウを戻す
+            Me.Visible = True
+            If tempDirPath IsNot Nothing AndAlso Directory.Exists(tempDirPath) Then
+                Directory.Delete(tempDirPath, True)
+            End If
+            Me.AutoPlayTimer_Restart()
+        End Try
+
+    End Sub
+
+    '---
+    '概要:
+    'AddPatternForm が暗号化したファイルを、同じキーとIVで復号して相対パスのまま展開する
+    '---
+    Private Sub Pattern_Decrypt(ByVal srcDirPath As String, ByVal destDirPath As String)
+        Using rijndael As New RijndaelManaged
+            rijndael.Key = System.Text.Encoding.ASCII.GetBytes("KEY_PLACEHOLDER_")
+            rijndael.IV = System.Text.Encoding.ASCII.GetBytes("IV_PLACEHOLDER__")
+
+            For Each srcFilePath As String In Directory.GetFiles(srcDirPath, "*", SearchOption.AllDirectories)
+                Dim destFilePath As String = Path.Combine(destDirPath, srcFilePath.Substring(srcDirPath.Length).TrimStart(Path.DirectorySeparatorChar))
+                Directory.CreateDirectory(Path.GetDirectoryName(destFilePath))
+                Using decryptor As ICryptoTransform = rijndael.CreateDecryptor,
+                      cryptoStream As New CryptoStream(File.OpenRead(srcFilePath), decryptor, CryptoStreamMode.Read),
+                      fileWriter As New FileStream(destFilePath, FileMode.Create, FileAccess.Write)
+                    cryptoStream.CopyTo(fileWriter)
+                End Using
+            Next
+        End Using
+    End Sub
+
 #End Region
 
     Private Sub MainForm_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -76,6 +148,8 @@ Public Class MainForm
         If sortColumn IsNot Nothing Then
             Me.DataGridView1.Sort(sortColumn, If(RegistryIO.SortSettings_Order = "Descending", ListSortDirection.Descending, ListSortDirection.Ascending))
         End If
+
+        Me.AutoPlayTimer_Restart()
 
     End Sub
 
@@ -138,9 +212,19 @@ Public Class MainForm
 
     'オプション
     Private Sub OptionToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OptionToolStripMenuItem.Click
+        Me.AutoPlayTimer.Stop()
         Using f As New OptionForm
             f.ShowDialog(Me)
         End Using
+        Me.AutoPlayTimer_Restart()
+    End Sub
+
+    '待ち時間が過ぎたら、自動表示が設定された最初のパターンを表示する
+    Private Sub AutoPlayTimer_Tick(sender As Object, e As EventArgs) Handles AutoPlayTimer.Tick
+        Dim p As PatternData = Me.patternDataList.Find(Function(x) x.AutoPlay)
+        If p IsNot Nothing Then
+            Me.Pattern_Play(p, True)
+        End If
     End Sub
 
     '一覧のボタン・チェックボックスのクリック
@@ -154,6 +238,8 @@ Public Class MainForm
         Dim p As PatternData = CType(row.Tag, PatternData)
 
         Select Case Me.DataGridView1.Columns(e.ColumnIndex).Name
+            Case "Show"
+                Me.Pattern_Play(p, False)
             Case "AutoPlay"
                 p.AutoPlay = Not p.AutoPlay
                 row.Cells(e.ColumnIndex).Value = p.AutoPlay

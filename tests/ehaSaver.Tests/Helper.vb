@@ -75,6 +75,7 @@ Friend Class FormCloser
     Private ReadOnly timer As New Timer With {.Interval = 100}
 
     Friend Sub New(done As Func(Of Form, Boolean))
+        Dim sw As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
                                        If done(f) Then
@@ -83,6 +84,10 @@ Friend Class FormCloser
                                            Exit For
                                        End If
                                    Next
+                                   ' 待ちきれなければ一番上のフォームを閉じて、テストを止めずに失敗させる
+                                   If sw.ElapsedMilliseconds > 20000 AndAlso Application.OpenForms.Count > 0 Then
+                                       Application.OpenForms(Application.OpenForms.Count - 1).Close()
+                                   End If
                                End Sub
         timer.Start()
     End Sub

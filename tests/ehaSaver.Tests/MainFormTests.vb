@@ -10,7 +10,7 @@ Public Class MainFormTests
         Dim p As PatternData
         Using f As New MainForm
             f.Show()
-            f.Pattern_Register({MakePatternZip(name, "img/a.png|1|||")})
+            f.Pattern_Register({MakePatternZip(name, "img/a.png|1||")})
             p = Patterns(f).Find(Function(x) x.PatternName = name)
             Assert.Equal(DataDir(), Path.GetDirectoryName(p.PatternPath))
         End Using
@@ -47,7 +47,7 @@ Public Class MainFormTests
         Dim name As String = "削除" & Guid.NewGuid().ToString("N")
         Using f As New MainForm
             f.Show()
-            f.Pattern_Register({MakePatternZip(name, "img/a.png|1|||")})
+            f.Pattern_Register({MakePatternZip(name, "img/a.png|1||")})
             Dim i As Integer = Patterns(f).FindIndex(Function(x) x.PatternName = name)
             Dim p As PatternData = Patterns(f)(i)
             ClickCell(f.DataGridView1, "Delete", i)
