@@ -62,11 +62,11 @@ Namespace AxWMPLib
         End Sub
 
         Public Property OcxState As AxHost.State
-        Public Property Ctlenabled As Boolean = True
-        Public Property enableContextMenu As Boolean = True
+        Public Property Ctlenabled As Boolean
+        Public Property enableContextMenu As Boolean
         Public Property stretchToFit As Boolean
-        Public Property uiMode As String = "full"
-        Public Property autoStart As Boolean = True Implements WMPLib.IWMPSettings.autoStart
+        Public Property uiMode As String
+        Public Property autoStart As Boolean Implements WMPLib.IWMPSettings.autoStart
         Public Property enableErrorDialogs As Boolean Implements WMPLib.IWMPSettings.enableErrorDialogs
 
         Public Sub setMode(ByVal bstrMode As String, ByVal varfMode As Boolean) Implements WMPLib.IWMPSettings.setMode

@@ -3,7 +3,6 @@
    libuser32.so として置く (Windows では本物の user32.dll が先に見つかる)。
    デバイス名は Mono の Screen.DeviceName と同じ名前を "\\.\" の後ろに付けたもの。 */
 #include <stdio.h>
-#include <string.h>
 #include <X11/Xlib.h>
 #include <X11/extensions/Xinerama.h>
 
