@@ -51,8 +51,8 @@ Public Class DisplayDevice
 		Dim i As Int32 = 0
 
 		Do While EnumDisplayDevices(Nothing, i, DevMode, 0)
-			' Exact match on 5; a device with any further flag bit set is skipped.
-			If DevMode.StateFlags = 5 Then
+			' Attached (1) and primary (4) must both be set; further flag bits are ignored.
+			If (DevMode.StateFlags And 5) = 5 Then
 				Return DevMode.DeviceName
 			End If
 			i += 1
@@ -67,8 +67,8 @@ Public Class DisplayDevice
 		Dim i As Int32 = 0
 
 		Do While EnumDisplayDevices(Nothing, i, DevMode, 0)
-			' Returns the first device whose flags are anything other than exactly 5.
-			If DevMode.StateFlags <> 5 Then
+			' Returns the first device attached to the desktop (1) that is not the primary (4).
+			If (DevMode.StateFlags And 5) = 1 Then
 				Return DevMode.DeviceName
 			End If
 			i += 1

@@ -211,9 +211,9 @@ Public Class PlayPatternForm
 
             If RegistryIO.Option_AutoPlayRandomStart And Me.autoPlay Then
                 Dim r As New Random
-                ' The result lies from -1 to Count - 1. Player_Preparation adds one before use and
-                ' wraps Count back to 0, so the first item shown is always a valid index.
-                Me.playIndex = r.Next(Me.playIndex, Me.contentsDataList.Count)
+                ' The result lies from -1 to Count - 2. Player_Preparation adds one before use, so
+                ' each item from 0 to Count - 1 is equally likely to be shown first.
+                Me.playIndex = r.Next(Me.playIndex, Me.contentsDataList.Count - 1)
             End If
 
         Catch
@@ -355,10 +355,11 @@ Public Class PlayPatternForm
     End Sub
 
     Private Function Image_Processing(ByVal displayWidth As Integer, ByVal displayHeight As Integer, ByVal imageFilePath As String) As Bitmap
+        Dim result As Bitmap = Nothing
         Try
             ' The caller owns this bitmap. ImagePlayer_Enabled disposes the previous one only
-            ' after the new one is assigned.
-            Dim result As New Bitmap(displayWidth, displayHeight)
+            ' after the new one is assigned; on a failure below it is disposed here.
+            result = New Bitmap(displayWidth, displayHeight)
             ' Disposing the source bitmap at the end of Using releases the file it was loaded
             ' from.
             Using c As Bitmap = New Bitmap(imageFilePath)
@@ -408,6 +409,7 @@ Public Class PlayPatternForm
             End Using
             Return result
         Catch
+            If result IsNot Nothing Then result.Dispose()
             Throw
         End Try
     End Function

@@ -160,6 +160,7 @@ Public Class RegistryIO
 					Dim k As RegistryKey = Registry.CurrentUser.OpenSubKey(REG_KEY_RUN.Replace("HKEY_CURRENT_USER\", ""), True)
 					' Passing False stops DeleteValue throwing when the entry is already absent.
 					Call k.DeleteValue("e-haSaver", False)
+					k.Close()
 					Return False
 				End If
 			Else 'Registory Not Found
@@ -167,6 +168,7 @@ Public Class RegistryIO
 				' stored.
 				Dim k As RegistryKey = Registry.CurrentUser.OpenSubKey(REG_KEY_RUN.Replace("HKEY_CURRENT_USER\", ""), True)
 				Call k.DeleteValue("e-haSaver", False)
+				k.Close()
 				Registry.SetValue("HKEY_CURRENT_USER\Software\calvotor,inc.\e-haSaver\Option", "AutoStartUp", 0, RegistryValueKind.DWord)
 				Return False
 			End If
@@ -180,6 +182,7 @@ Public Class RegistryIO
 			Else
 				Dim k As RegistryKey = Registry.CurrentUser.OpenSubKey(REG_KEY_RUN.Replace("HKEY_CURRENT_USER\", ""), True)
 				Call k.DeleteValue("e-haSaver", False)
+				k.Close()
 				Registry.SetValue("HKEY_CURRENT_USER\Software\calvotor,inc.\e-haSaver\Option", "AutoStartUp", 0, RegistryValueKind.DWord)
 			End If
 		End Set
