@@ -171,7 +171,7 @@ Public Class AddPatternForm
                     rijndael.Key = System.Text.Encoding.ASCII.GetBytes("KEY_PLACEHOLDER_")
                     rijndael.IV = System.Text.Encoding.ASCII.GetBytes("IV_PLACEHOLDER__")
 
-                    Using decryptor As System.Security.Cryptography.ICryptoTransform = rijndael.CreateEncryptor
+                    Using encryptor As System.Security.Cryptography.ICryptoTransform = rijndael.CreateEncryptor
                         'フォルダ探索
                         For Each zipEntry As ZipEntry In zipFile
                             If Me.BackgroundWorker1.CancellationPending Then
@@ -195,7 +195,7 @@ Public Class AddPatternForm
 
                             Using decryptStream As New System.IO.MemoryStream
                                 Using fileWriter As New FileStream(extractFilePath, FileMode.Create, FileAccess.Write)
-                                    Using encryptStreamWriter = New CryptoStream(fileWriter, decryptor, CryptoStreamMode.Write)
+                                    Using encryptStreamWriter = New CryptoStream(fileWriter, encryptor, CryptoStreamMode.Write)
                                         '一旦MemoryStreamに解凍した上で暗号化してFileStreamに書き込み
                                         zipEntry.Extract(decryptStream)    '解凍してMemoryStreamに格納
                                         decryptStream.Position = 0 '先頭に戻す
