@@ -45,36 +45,36 @@ Public Class DisplayDevice
 
 
 	Public Shared Function GetPrimaryDeviceName() As String
-		Dim DevMode As New DISPLAY_DEVICE()
+		Dim device As New DISPLAY_DEVICE()
 		' The API reads cb to know the struct size, so it must be set before the first call.
-		DevMode.cb = Marshal.SizeOf(DevMode)
+		device.cb = Marshal.SizeOf(device)
 		Dim i As Int32 = 0
 
-		Do While EnumDisplayDevices(Nothing, i, DevMode, 0)
+		Do While EnumDisplayDevices(Nothing, i, device, 0)
 			' Attached (1) and primary (4) must both be set; further flag bits are ignored.
-			If (DevMode.StateFlags And 5) = 5 Then
-				Return DevMode.DeviceName
+			If (device.StateFlags And 5) = 5 Then
+				Return device.DeviceName
 			End If
 			i += 1
 		Loop
 
-		Return DevMode.DeviceName
+		Return device.DeviceName
 	End Function
 
 	Public Shared Function GetSecondlyDeviceName() As String
-		Dim DevMode As New DISPLAY_DEVICE()
-		DevMode.cb = Marshal.SizeOf(DevMode)
+		Dim device As New DISPLAY_DEVICE()
+		device.cb = Marshal.SizeOf(device)
 		Dim i As Int32 = 0
 
-		Do While EnumDisplayDevices(Nothing, i, DevMode, 0)
+		Do While EnumDisplayDevices(Nothing, i, device, 0)
 			' Returns the first device attached to the desktop (1) that is not the primary (4).
-			If (DevMode.StateFlags And 5) = 1 Then
-				Return DevMode.DeviceName
+			If (device.StateFlags And 5) = 1 Then
+				Return device.DeviceName
 			End If
 			i += 1
 		Loop
 
-		Return DevMode.DeviceName
+		Return device.DeviceName
 	End Function
 
 	''' <summary>
@@ -82,17 +82,17 @@ Public Class DisplayDevice
 	''' equals deviceName; an empty string when no device matches.
 	''' </summary>
 	Public Shared Function GetDeviceString(deviceName As String) As String
-		Dim DevMode As New DISPLAY_DEVICE()
-		DevMode.cb = Marshal.SizeOf(DevMode)
+		Dim device As New DISPLAY_DEVICE()
+		device.cb = Marshal.SizeOf(device)
 		Dim i As Int32 = 0
 
-		Do While EnumDisplayDevices(Nothing, i, DevMode, 0)
-			Dim name As String = DevMode.DeviceName
+		Do While EnumDisplayDevices(Nothing, i, device, 0)
+			Dim name As String = device.DeviceName
 			If name.IndexOf("\\") > -1 Then
 				name = name.Substring(name.LastIndexOf("\")+1)
 			End If
 			If name = deviceName Then
-				Return DevMode.DeviceString
+				Return device.DeviceString
 			End If
 			i += 1
 		Loop
