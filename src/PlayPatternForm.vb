@@ -63,10 +63,10 @@ Public Class PlayPatternForm
         screens.AddRange(Screen.AllScreens)
         ' Matches the configured display by trimmed device name. If it is not found, the primary
         ' screen is used and its name is stored as the new setting.
-        Dim ufs As Screen = screens.Find(Function(s As Screen) _
+        Dim foundScreen As Screen = screens.Find(Function(s As Screen) _
                                   If(DisplayDevice.GetTrimmedDeviceName(s) = RegistryIO.Option_DisplayDeviceName, True, False))
-        If ufs IsNot Nothing Then
-            Me.SetBounds(ufs.Bounds.X, ufs.Bounds.Y, ufs.Bounds.Width, ufs.Bounds.Height)
+        If foundScreen IsNot Nothing Then
+            Me.SetBounds(foundScreen.Bounds.X, foundScreen.Bounds.Y, foundScreen.Bounds.Width, foundScreen.Bounds.Height)
         Else
             'UnfoundScreen
             Me.SetBounds(Screen.PrimaryScreen.Bounds.X, Screen.PrimaryScreen.Bounds.Y, Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
