@@ -195,11 +195,11 @@ Public Class PlayPatternForm
                         ' today at both ends, so a row is shown on its start and end dates.
                         If (Date.TryParse(item(2), sd) And Date.TryParse(item(3), ed)) Then
                             If (sd <= Microsoft.VisualBasic.Today) And (ed >= Microsoft.VisualBasic.Today) Then
-                                If [Player_Select](filePath) <> PlayerType.None Then _
+                                If Player_Select(filePath) <> PlayerType.None Then _
                                     Me.contentsDataList.Add(New ContentsData(filePath, sec))
                             End If
                         Else
-                            If [Player_Select](item(0)) <> PlayerType.None Then _
+                            If Player_Select(item(0)) <> PlayerType.None Then _
                                 Me.contentsDataList.Add(New ContentsData(filePath, sec))
                         End If
                     End If
@@ -221,7 +221,7 @@ Public Class PlayPatternForm
         End Try
     End Sub
 
-    Private Function [Player_Select](ByVal fileName As String) As PlayerType
+    Private Function Player_Select(ByVal fileName As String) As PlayerType
         ' Only the extension decides the player. Any other extension returns None and is left out
         ' of the list.
         Select Case Path.GetExtension(fileName).ToLower()
@@ -241,7 +241,7 @@ Public Class PlayPatternForm
             Me.playIndex += 1
             ' Wraps to the first item after the last one, so the playlist repeats endlessly.
             If Me.playIndex > Me.contentsDataList.Count - 1 Then Me.playIndex = 0
-            Dim player As PlayerType = [Player_Select](Me.contentsDataList(Me.playIndex).SourceFile)
+            Dim player As PlayerType = Player_Select(Me.contentsDataList(Me.playIndex).SourceFile)
             Select Case player
                 Case PlayerType.Image
                     ' The new player is shown and brought forward before the other one is hidden,
