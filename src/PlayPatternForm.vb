@@ -301,8 +301,7 @@ Public Class PlayPatternForm
                     .currentPlaylist.clear()
                     .close()
                 End If
-                Dim m As WMPLib.IWMPMedia = .newMedia(Me.contentsDataList(pIndex).SourceFile)
-                .currentMedia = m
+                .currentMedia = .newMedia(Me.contentsDataList(pIndex).SourceFile)
                 .Visible = True
 
                 .BringToFront()
