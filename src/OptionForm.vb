@@ -44,7 +44,6 @@ Public Class OptionForm
                 .DropDownWidth = CInt(Math.Ceiling(maxWidth + g.MeasureString(" ", .Font).Width))
                 ' A saved name not in the list leaves no selection, which OKButton_Click rejects.
                 .SelectedValue = RegistryIO.Option_DisplayDeviceName
-                g.Dispose()
             End Using
         End With
 
